@@ -16,11 +16,11 @@ Module CounterOfferProcessor
     ''' removes it from the collection, and a forward loop would skip the row that follows it.
     ''' </summary>
     Public Sub PurgeOldRows()
-        If DataStore.ej.Tables(StringTable.jv(-265463241)).Rows.Count <> 0 Then
-            For rowIndex As Integer = (DataStore.ej.Tables(StringTable.jv(-265463241)).Rows.Count - 1) To 0 Step -1
+        If gudsAuction.Tables(StringTable.jv(-265463241)).Rows.Count <> 0 Then
+            For rowIndex As Integer = (gudsAuction.Tables(StringTable.jv(-265463241)).Rows.Count - 1) To 0 Step -1
                 ' The date column must hold a value CDate accepts.
-                If DateDiff(DateInterval.Day, CDate(DataStore.ej.Tables(StringTable.jv(-265463241)).Rows(rowIndex).Item(StringTable.jv(-265463171))), Now) > 10 Then
-                    DataStore.ej.Tables(StringTable.jv(-265463241)).Rows(rowIndex).Delete()
+                If DateDiff(DateInterval.Day, CDate(gudsAuction.Tables(StringTable.jv(-265463241)).Rows(rowIndex).Item(StringTable.jv(-265463171))), Now) > 10 Then
+                    gudsAuction.Tables(StringTable.jv(-265463241)).Rows(rowIndex).Delete()
                 End If
             Next
         End If
@@ -36,23 +36,23 @@ Module CounterOfferProcessor
         Dim bestIndex As Integer = -1
 
         searchText = searchText.ToLower()
-        If DataStore.ej.Tables(StringTable.jv(-265463152)).Rows.Count = 0 Then
+        If gudsAuction.Tables(StringTable.jv(-265463152)).Rows.Count = 0 Then
             Return -1
         End If
         Dim bestValue As Single
         Dim multipleFound As Boolean
 
-        For rowIndex As Integer = 0 To DataStore.ej.Tables(StringTable.jv(-265463152)).Rows.Count - 1
+        For rowIndex As Integer = 0 To gudsAuction.Tables(StringTable.jv(-265463152)).Rows.Count - 1
             '<--- Find search terms --->
-            Dim searchTerm As Object = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.jv(-265479081), New Object() {DataStore.ej.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463066))}, Nothing, Nothing, Nothing)
+            Dim searchTerm As Object = NewLateBinding.LateGet(Nothing, GetType(Strings), StringTable.jv(-265479081), New Object() {gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463066))}, Nothing, Nothing, Nothing)
             ' InStr returns 1 for a zero-length search term, so a rule with an empty term matches
             ' every title.
             If InStr(1, searchText, CStr(searchTerm)) > 0 Then
                 Dim isMatch As Boolean = True
-                If Val(DataStore.ej.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077))) > 0 Then
+                If Val(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077))) > 0 Then
                     ' price must convert with CDbl. The comparison is exact, so a rule price of 20
                     ' does not match a listing at 19.99.
-                    If Val(DataStore.ej.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077))) <> CDbl(price) Then
+                    If Val(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077))) <> CDbl(price) Then
                         isMatch = False
                     End If
                 End If
@@ -63,8 +63,8 @@ Module CounterOfferProcessor
                         '<--- Multiple records found, flag it --->
                         multipleFound = True
                     End If
-                    If Val(DataStore.ej.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463254))) > bestValue Then
-                        bestValue = Val(DataStore.ej.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463254)))
+                    If Val(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463254))) > bestValue Then
+                        bestValue = Val(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463254)))
                         bestIndex = rowIndex
                     End If
                 End If
@@ -85,13 +85,13 @@ Module CounterOfferProcessor
     ''' "10" do not match. Rows are added in that form when the user answers Yes.
     ''' </summary>
     Private Function IsOfferRecorded(ByVal itemId As String, ByVal buyerId As String, ByVal offerAmount As String) As Boolean
-        If DataStore.ej.Tables(StringTable.jv(-265463241)).Rows.Count = 0 Then
+        If gudsAuction.Tables(StringTable.jv(-265463241)).Rows.Count = 0 Then
             Return False
         End If
-        For rowIndex As Integer = 0 To DataStore.ej.Tables(StringTable.jv(-265463241)).Rows.Count - 1
-            If DataStore.ej.Tables(StringTable.jv(-265463241)).Rows(rowIndex)(StringTable.jv(-265463130)) = buyerId Then
-                If DataStore.ej.Tables(StringTable.jv(-265463241)).Rows(rowIndex)(StringTable.jv(-265463269)) = itemId Then
-                    If DataStore.ej.Tables(StringTable.jv(-265463241)).Rows(rowIndex)(StringTable.jv(-265463188)) = offerAmount Then
+        For rowIndex As Integer = 0 To gudsAuction.Tables(StringTable.jv(-265463241)).Rows.Count - 1
+            If gudsAuction.Tables(StringTable.jv(-265463241)).Rows(rowIndex)(StringTable.jv(-265463130)) = buyerId Then
+                If gudsAuction.Tables(StringTable.jv(-265463241)).Rows(rowIndex)(StringTable.jv(-265463269)) = itemId Then
+                    If gudsAuction.Tables(StringTable.jv(-265463241)).Rows(rowIndex)(StringTable.jv(-265463188)) = offerAmount Then
                         Return True
                     End If
                 End If
@@ -108,7 +108,7 @@ Module CounterOfferProcessor
 
         Application.DoEvents()
         isRunning = True
-        If DataStore.ej.Tables(StringTable.jv(-265463126)).Rows.Count = 0 Then
+        If gudsAuction.Tables(StringTable.jv(-265463126)).Rows.Count = 0 Then
             MsgBox(StringTable.jv(-265478679), , StringTable.jv(-265478857))
             If AppState.hs = False Then
                 Dim settingsForm As New CounterOffer.frmSettings
@@ -151,8 +151,8 @@ Module CounterOfferProcessor
         Dim offerId As String
         Dim sectionEnd As Integer
 
-        For rowIndex As Integer = 0 To DataStore.ej.Tables(StringTable.jv(-265463126)).Rows.Count - 1
-            accountName = DataStore.ej.Tables(StringTable.jv(-265463126)).Rows(rowIndex)(StringTable.jv(-265463130))
+        For rowIndex As Integer = 0 To gudsAuction.Tables(StringTable.jv(-265463126)).Rows.Count - 1
+            accountName = gudsAuction.Tables(StringTable.jv(-265463126)).Rows(rowIndex)(StringTable.jv(-265463130))
             pageNumber = 1
             ' The counts are per account, and the summary after the page loop reports only this
             ' account.
@@ -306,7 +306,7 @@ Module CounterOfferProcessor
                 AppState.hq.cl(StringTable.jv(-265485277), 2, -1)
             Else
                 ' The settings table must have at least one row. Every settings read uses Rows(0).
-                If DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) = True Then
+                If gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) = True Then
                     AppState.hq.cl(CStr(acceptedCount) & StringTable.jv(-265485293) & TextUtils.hx(acceptedCount) & StringTable.jv(-265485216) & CStr(counteredCount) & StringTable.jv(-265485237) & TextUtils.hx(counteredCount) & StringTable.jv(-265485232) & CStr(skippedCount) & StringTable.jv(-265485293) & TextUtils.hx(skippedCount) & StringTable.jv(-265484869), 2, -1)
                 Else
                     AppState.hp.cf(StringTable.jv(-265484823) & CStr(acceptedCount) & StringTable.jv(-265485293) & TextUtils.hx(acceptedCount) & StringTable.jv(-265484814), AppState.hp.ce, 8000)
@@ -564,7 +564,7 @@ Module CounterOfferProcessor
             If offerNote = StringTable.jv(-265484177) Then
                 offerNote = String.Empty
             End If
-        ElseIf Not (DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463023)) = StringTable.jv(-265479845)) Then
+        ElseIf Not (gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463023)) = StringTable.jv(-265479845)) Then
             skippedCount += 1
             AppState.hq.cl(AppState.hv & StringTable.jv(-265484168), 3, -1)
             AppState.hq.cl(AppState.hv & StringTable.jv(-265484203), 3, -1)
@@ -588,7 +588,7 @@ Module CounterOfferProcessor
 
         ' When this settings flag is true, every offer that got this far takes this branch and
         ' returns, so the rule lookup and the percentage thresholds below never run for it.
-        If DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463008)) = True Then
+        If gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463008)) = True Then
             startPos = InStr(1, offerHtml, StringTable.jv(-265483978))
             If startPos > 0 Then
                 endPos = InStr(startPos, offerHtml, StringTable.jv(-265484518))
@@ -605,7 +605,7 @@ Module CounterOfferProcessor
                 End If
             End If
 
-            If Not DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
+            If Not gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
                 requestUrl = StringTable.jv(-265483958) & itemId & StringTable.jv(-265482620) & formToken & StringTable.jv(-265482603) & offerId
                 offerHtml = HttpFetcher.lm(requestUrl, accountName)
                 Dim responseToken As String = String.Empty
@@ -652,7 +652,7 @@ Module CounterOfferProcessor
         ' item and unit amount are already recorded. A Yes records them and returns without
         ' acting, so on a later run the prompt is bypassed and the rules decide. A No is counted
         ' as skipped. Any other result is logged only and will be asked again next run.
-        If offerNote <> String.Empty And DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463224)) = True Then
+        If offerNote <> String.Empty And gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463224)) = True Then
             If IsOfferRecorded(itemId, buyerId, offerAmount) = False Then
                 '<--- Check offered amounts --->
                 Dim offerPrompt As New CounterOffer.cMessageBox()
@@ -665,12 +665,12 @@ Module CounterOfferProcessor
                 Loop While offerPrompt.Results = 0
                 If offerPrompt.Results = vbYes Then
                     Dim recordRow As DataRow
-                    recordRow = DataStore.ej.Tables(StringTable.jv(-265463241)).NewRow()
+                    recordRow = gudsAuction.Tables(StringTable.jv(-265463241)).NewRow()
                     recordRow(StringTable.jv(-265463269)) = itemId
                     recordRow(StringTable.jv(-265463130)) = buyerId
                     recordRow(StringTable.jv(-265463188)) = offerAmount
                     recordRow(StringTable.jv(-265463171)) = Now
-                    DataStore.ej.Tables(StringTable.jv(-265463241)).Rows.Add(recordRow)
+                    gudsAuction.Tables(StringTable.jv(-265463241)).Rows.Add(recordRow)
                     Return
                 ElseIf offerPrompt.Results = 7 Then
                     skippedCount += 1
@@ -690,11 +690,11 @@ Module CounterOfferProcessor
         ' defaults in the settings row are used.
         ruleIndex = FindBestRow(itemTitle, listPrice)
         If ruleIndex = -1 Then
-            acceptPercent = Val(DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463254)))
-            counterMessage = CStr(NewLateBinding.LateGet(Nothing, GetType(System.Web.HttpUtility), StringTable.jv(-265483230), New Object() {DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463052))}, Nothing, Nothing, Nothing))
+            acceptPercent = Val(gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463254)))
+            counterMessage = CStr(NewLateBinding.LateGet(Nothing, GetType(System.Web.HttpUtility), StringTable.jv(-265483230), New Object() {gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463052))}, Nothing, Nothing, Nothing))
         Else
-            acceptPercent = Val(DataStore.ej.Tables(StringTable.jv(-265463152)).Rows(ruleIndex)(StringTable.jv(-265463254)))
-            counterMessage = CStr(NewLateBinding.LateGet(Nothing, GetType(System.Web.HttpUtility), StringTable.jv(-265483230), New Object() {DataStore.ej.Tables(StringTable.jv(-265463152)).Rows(ruleIndex)(StringTable.jv(-265463052))}, Nothing, Nothing, Nothing))
+            acceptPercent = Val(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(ruleIndex)(StringTable.jv(-265463254)))
+            counterMessage = CStr(NewLateBinding.LateGet(Nothing, GetType(System.Web.HttpUtility), StringTable.jv(-265483230), New Object() {gudsAuction.Tables(StringTable.jv(-265463152)).Rows(ruleIndex)(StringTable.jv(-265463052))}, Nothing, Nothing, Nothing))
         End If
         ' Both percentages must be between 1 and 100. Val turns non-numeric settings into 0, and
         ' the offer is then skipped.
@@ -706,7 +706,7 @@ Module CounterOfferProcessor
             AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
-        minimumPercent = Val(DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462845)))
+        minimumPercent = Val(gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462845)))
         If minimumPercent < 1 Or minimumPercent > 100 Then
             skippedCount += 1
             AppState.hq.cl(AppState.hv & StringTable.jv(-265483151), 3, -1)
@@ -725,7 +725,7 @@ Module CounterOfferProcessor
         If offerPercent < acceptPercent And offerPercent < minimumPercent Then
             '<--- Given Counter Offer --->
             Dim counterAmount As Double = Math.Round(Val(listPrice) * (acceptPercent / 100), 2)
-            If DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462853)) = True Then
+            If gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462853)) = True Then
                 counterAmount = Math.Round(counterAmount)
             End If
             ' Only a very small list price reaches zero here. Example: 0.004 at 50 percent rounds
@@ -739,7 +739,7 @@ Module CounterOfferProcessor
                 Return
             End If
 
-            If Not DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
+            If Not gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
                 requestUrl = StringTable.jv(-265482779) & itemId & StringTable.jv(-265483000) & CStr(quantity) & StringTable.jv(-265482983) & CStr(counterAmount) & StringTable.jv(-265482985) & counterMessage & StringTable.jv(-265482905) & offerId & StringTable.jv(-265482914)
 
 RetryAlt:
@@ -800,7 +800,7 @@ RetryAlt:
 
                     ' When the settings flag is set, no request is sent, but the offer is still
                     ' counted and logged as accepted. The counter branch does the same.
-                    If Not DataStore.ej.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
+                    If Not gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
                         ' The accept request sends the per-unit amount and the quantity together
                         ' with the token.
                         offerHtml = HttpFetcher.lm(StringTable.jv(-265473163) & itemId & StringTable.jv(-265483000) & CStr(quantity) & StringTable.jv(-265482983) & offerAmount & StringTable.jv(-265473910) & offerId & StringTable.jv(-265473900) & formToken & StringTable.jv(-265473820), accountName)

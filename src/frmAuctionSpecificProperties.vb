@@ -40,14 +40,14 @@ Public Class frmAuctionSpecificProperties
             Exit Sub
         End If
 
-        If vAuctionID = String.Empty Then
+        If gsAUCTIONID = String.Empty Then
             'New auction property is being registered
 
-            If dSet.Tables(DB.cANTspecificProperty).Rows.Count > 0 Then
-                For vLoop = 0 To dSet.Tables(DB.cANTspecificProperty).Rows.Count - 1
+            If gudsAuction.Tables(gsAUCTION_SPECIFIC).Rows.Count > 0 Then
+                For vLoop = 0 To gudsAuction.Tables(gsAUCTION_SPECIFIC).Rows.Count - 1
                     ' The duplicate check runs only for new entries. Titles are compared ignoring
-                    ' case, and the price is compared as entered.
-                    If dSet.Tables(DB.cANTspecificProperty).Rows(vLoop)(DB.cName).ToString.ToLower = Me.KeywordTextBox.Text.ToLower AndAlso dSet.Tables(DB.cANTspecificProperty).Rows(vLoop)(DB.cItemBuyPrice) = Me.BinPriceTextBox.Text Then
+                    ' case, and the price is compared as entered. Rows marked deleted are passed over.
+                    If gudsAuction.Tables(gsAUCTION_SPECIFIC).Rows(vLoop).RowState <> DataRowState.Deleted AndAlso gudsAuction.Tables(gsAUCTION_SPECIFIC).Rows(vLoop)(gsKEY).ToString.ToLower = Me.KeywordTextBox.Text.ToLower AndAlso gudsAuction.Tables(gsAUCTION_SPECIFIC).Rows(vLoop)(gsAUCTION) = Me.BinPriceTextBox.Text Then
                         MsgBox("You already have a title created with this exact title and buy price.  In other words, duplicates are not allowed.", MsgBoxStyle.Exclamation, Me.BinPriceLabel.Text)
                         Me.KeywordTextBox.Focus()
                         Exit Sub
@@ -56,17 +56,17 @@ Public Class frmAuctionSpecificProperties
             End If
         Else
             'Removing the old auction entry's data prior to, basically.  updating it
-            vIndex = FindRowIndex(DB.cANTspecificProperty, DB.cAuctionID, vAuctionID)
+            vIndex = FindStringInDataset(gsAUCTION_SPECIFIC, "Key", gsAUCTIONID)
 
             ' The old row is only marked deleted, and the replacement row below reuses the same
-            ' vAuctionID, so an edit keeps its ID.
-            dSet.Tables(DB.cANTspecificProperty).Rows(vIndex).Delete()
+            ' gsAUCTIONID, so an edit keeps its ID.
+            gudsAuction.Tables(gsAUCTION_SPECIFIC).Rows(vIndex).Delete()
         End If
 
-        vItem = dSet.Tables(DB.cANTspecificProperty).NewRow
+        vItem = gudsAuction.Tables(gsAUCTION_SPECIFIC).NewRow
 
-        vItem(DB.cName) = Me.KeywordTextBox.Text
-        vItem(DB.cBestOfferMessage) = Me.BestOfferMessageTextBox.Text
+        vItem(gsKEY) = Me.KeywordTextBox.Text
+        vItem(gsBEST_OFFER_MESSAGE) = Me.BestOfferMessageTextBox.Text
 
 
         oRanNum = Val(Me.MinimumOfferPercentageTextBox.Text)
@@ -75,25 +75,25 @@ Public Class frmAuctionSpecificProperties
             oRanNum = 100
         End If
 
-        vItem(DB.cMinimumOfferPercentage) = oRanNum
-        vItem(DB.cItemBuyPrice) = Me.BinPriceTextBox.Text
+        vItem(gsPERCENTAGE_DISCOUNT) = oRanNum
+        vItem(gsAUCTION) = Me.BinPriceTextBox.Text
 
 
-        If vAuctionID = String.Empty Then
+        If gsAUCTIONID = String.Empty Then
             ' An ID is obtained only after every check has passed.
-            vAuctionID = NewDatasetEntry()
+            gsAUCTIONID = NewDatasetEntry()
         End If
 
-        vItem(DB.cAuctionID) = vAuctionID
+        vItem("Key") = gsAUCTIONID
 
-        dSet.Tables(DB.cANTspecificProperty).Rows.Add(vItem)
+        gudsAuction.Tables(gsAUCTION_SPECIFIC).Rows.Add(vItem)
 
         Me.Close()
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelButton.Click
-        ' After the form closes, an empty vAuctionID means nothing was saved.
-        vAuctionID = String.Empty
+        ' After the form closes, an empty gsAUCTIONID means nothing was saved.
+        gsAUCTIONID = String.Empty
 
         Me.Close()
     End Sub

@@ -58,15 +58,16 @@ Module modGlobals
             .Add("Key", GetType(String))
         End With
 
-        Dim settings As DataTable = gudsAuction.Tables.Add(gsSETTINGS)
-        settings.Columns.Add(gsPERCENTAGE_DISCOUNT, GetType(Single)).DefaultValue = 80
-        settings.Columns.Add(StringTable.jv(-265462845), GetType(Single)).DefaultValue = 60
-        settings.Columns.Add(gsBEST_OFFER_MESSAGE, GetType(String)).DefaultValue = String.Empty
-        For Each flag As Integer In New Integer() {-265462853, -265462868, -265463224, -265463008}
-            settings.Columns.Add(StringTable.jv(flag), GetType(Boolean)).DefaultValue = False
-        Next
-        settings.Columns.Add(StringTable.jv(-265463023), GetType(String)).DefaultValue = StringTable.jv(-265479845)
-        settings.Rows.Add(settings.NewRow())
+        With gudsAuction.Tables.Add(gsSETTINGS)
+            .Columns.Add(gsPERCENTAGE_DISCOUNT, GetType(Single))
+            .Columns.Add(StringTable.jv(-265462845), GetType(Single))
+            .Columns.Add(gsBEST_OFFER_MESSAGE, GetType(String))
+            For Each flag As Integer In New Integer() {-265462853, -265462868, -265463224, -265463008}
+                .Columns.Add(StringTable.jv(flag), GetType(Boolean))
+            Next
+            .Columns.Add(StringTable.jv(-265463023), GetType(String))
+            .Rows.Add(80, 60, String.Empty, False, False, False, False, StringTable.jv(-265479845))
+        End With
 
         gudsAuction.Tables.Add(StringTable.jv(-265463126)).Columns.Add(StringTable.jv(-265463130), GetType(String))
 

@@ -49,10 +49,11 @@ Module CounterOfferProcessor
             ' every title.
             If InStr(1, searchText, CStr(searchTerm)) > 0 Then
                 Dim isMatch As Boolean = True
-                If Val(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077))) > 0 Then
-                    ' price must convert with CDbl. The comparison is exact, so a rule price of 20
-                    ' does not match a listing at 19.99.
-                    If Val(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077))) <> CDbl(price) Then
+                If Val(Replace(Replace(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077)).ToString(), "$", String.Empty), ",", String.Empty)) > 0 Then
+                    ' price must convert with CDbl. The rule's price is kept as entered, so its $ and ,
+                    ' are stripped as the rules dialog does. The comparison is exact, so a rule price
+                    ' of 20 does not match a listing at 19.99.
+                    If Val(Replace(Replace(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077)).ToString(), "$", String.Empty), ",", String.Empty)) <> CDbl(price) Then
                         isMatch = False
                     End If
                 End If
@@ -106,8 +107,8 @@ Module CounterOfferProcessor
             Return
         End If
 
-        Application.DoEvents()
         isRunning = True
+        Application.DoEvents()
         If gudsAuction.Tables(StringTable.jv(-265463126)).Rows.Count = 0 Then
             MsgBox(StringTable.jv(-265478679), , StringTable.jv(-265478857))
             If AppState.hs = False Then
@@ -742,11 +743,13 @@ Module CounterOfferProcessor
             If Not gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
                 requestUrl = StringTable.jv(-265482779) & itemId & StringTable.jv(-265483000) & CStr(quantity) & StringTable.jv(-265482983) & CStr(counterAmount) & StringTable.jv(-265482985) & counterMessage & StringTable.jv(-265482905) & offerId & StringTable.jv(-265482914)
 
+                Dim messageDropped As Boolean = False
 RetryAlt:
                 offerHtml = HttpFetcher.lm(requestUrl, accountName)
                 ' When the response carries this marker, the request is rebuilt without the
-                ' counter message and fetched again.
-                If InStr(1, offerHtml.ToLower(), StringTable.jv(-265473396)) > 0 Then
+                ' counter message and fetched once more.
+                If Not messageDropped And InStr(1, offerHtml.ToLower(), StringTable.jv(-265473396)) > 0 Then
+                    messageDropped = True
                     requestUrl = StringTable.jv(-265482779) & itemId & StringTable.jv(-265483000) & CStr(quantity) & StringTable.jv(-265482983) & CStr(counterAmount) & StringTable.jv(-265482905) & offerId & StringTable.jv(-265482914)
                     AppState.hq.cl(AppState.hv & StringTable.jv(-265473298), 1, -1)
                     GoTo RetryAlt

@@ -17,8 +17,9 @@ Public Class frmAuctionSpecificProperties
             vText = Replace(vText, ",", String.Empty)
 
             ' The $ and , are stripped first, so "$1,250.50" becomes "1250.50" and Val reads
-            ' 1250.5. An empty price skips this check; text that Val reads as zero is rejected.
-            If Val(vText) = 0.0 Then
+            ' 1250.5. An empty price skips this check; text that Val reads as zero is rejected
+            ' unless it is a number, since zero means no buy option.
+            If Val(vText) = 0.0 And Not IsNumeric(vText) Then
                 MsgBox("Not sure what you put in Item Buy Price, but I can not figure it out.  Thus, please fix it.", _
                 MsgBoxStyle.Exclamation, "Item Buy Price")
                 Me.BinPriceTextBox.Focus()
@@ -27,7 +28,7 @@ Public Class frmAuctionSpecificProperties
         End If
 
 
-        If Me.KeywordTextBox.Text = String.Empty And Val(Me.BinPriceTextBox.Text) = 0.0 Then
+        If Me.KeywordTextBox.Text = String.Empty And Val(vText) = 0.0 Then
             MsgBox("Please enter your Auction Title.", MsgBoxStyle.Exclamation, Me.BinPriceLabel.Text)
             Me.KeywordTextBox.Focus()
             Exit Sub

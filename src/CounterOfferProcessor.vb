@@ -49,11 +49,13 @@ Module CounterOfferProcessor
             ' every title.
             If InStr(1, searchText, CStr(searchTerm)) > 0 Then
                 Dim isMatch As Boolean = True
-                If Val(Replace(Replace(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077)).ToString(), "$", String.Empty), ",", String.Empty)) > 0 Then
-                    ' price must convert with CDbl. The rule's price is kept as entered, so its $ and ,
-                    ' are stripped as the rules dialog does. The comparison is exact, so a rule price
-                    ' of 20 does not match a listing at 19.99.
-                    If Val(Replace(Replace(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077)).ToString(), "$", String.Empty), ",", String.Empty)) <> CDbl(price) Then
+                ' The rule's price is kept as entered, so it is read like the listing's price,
+                ' without its $ and ,.
+                Dim rulePrice As Double = Val(TextUtils.ic(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077)).ToString()))
+                If rulePrice > 0 Then
+                    ' price must convert with CDbl. The comparison is exact, so a rule price of 20
+                    ' does not match a listing at 19.99.
+                    If rulePrice <> CDbl(price) Then
                         isMatch = False
                     End If
                 End If

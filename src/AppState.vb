@@ -4,9 +4,9 @@
 ''' </summary>
 Module AppState
 
-    Public hq As cActivityLog
-    Public hp As cTrayNotice
-    Public hv As String = "    "
-    Public hs As Boolean
+    Public ActivityLog As cActivityLog
+    Public TrayNotice As cTrayNotice
+    Public OfferIndent As String = "    "
+    Public SettingsOpen As Boolean
 
 End Module

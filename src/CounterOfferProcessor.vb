@@ -51,7 +51,7 @@ Module CounterOfferProcessor
                 Dim isMatch As Boolean = True
                 ' The rule's price is kept as entered, so it is read like the listing's price,
                 ' without its $ and ,.
-                Dim rulePrice As Double = Val(TextUtils.ic(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077)).ToString()))
+                Dim rulePrice As Double = Val(TextUtils.PriceDigits(gudsAuction.Tables(StringTable.jv(-265463152)).Rows(rowIndex)(StringTable.jv(-265463077)).ToString()))
                 If rulePrice > 0 Then
                     ' price must convert with CDbl. The comparison is exact, so a rule price of 20
                     ' does not match a listing at 19.99.
@@ -76,7 +76,7 @@ Module CounterOfferProcessor
 
         If multipleFound = True Then
             '<--- Write to Activity Log --->
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265478749), 3, -1)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265478749), 3, -1)
         End If
 
         Return bestIndex
@@ -113,21 +113,21 @@ Module CounterOfferProcessor
         Application.DoEvents()
         If gudsAuction.Tables(StringTable.jv(-265463126)).Rows.Count = 0 Then
             MsgBox(StringTable.jv(-265478679), , StringTable.jv(-265478857))
-            If AppState.hs = False Then
+            If AppState.SettingsOpen = False Then
                 Dim settingsForm As New CounterOffer.frmSettings
-                AppState.hs = True
+                AppState.SettingsOpen = True
                 settingsForm.Show()
                 ' Setting TopMost and then clearing it brings the form to the front once without
                 ' keeping it above other windows.
                 settingsForm.TopMost = True
                 settingsForm.TopMost = False
-                ' The loop spins until the settings form clears AppState.hs.
-                Do While AppState.hs = True
+                ' The loop spins until the settings form clears AppState.SettingsOpen.
+                Do While AppState.SettingsOpen = True
                     System.Windows.Forms.Application.DoEvents()
                 Loop
-                For tabIndex As Integer = 0 To settingsForm.jw.TabPages.Count - 1
-                    If settingsForm.jw.TabPages(tabIndex).Text = StringTable.jv(-265461663) Then
-                        settingsForm.jw.SelectedTab = settingsForm.jw.TabPages(tabIndex)
+                For tabIndex As Integer = 0 To settingsForm.SettingsTabControl.TabPages.Count - 1
+                    If settingsForm.SettingsTabControl.TabPages(tabIndex).Text = StringTable.jv(-265461663) Then
+                        settingsForm.SettingsTabControl.SelectedTab = settingsForm.SettingsTabControl.TabPages(tabIndex)
                     End If
                 Next
             End If
@@ -163,30 +163,30 @@ Module CounterOfferProcessor
             skippedCount = 0
             counteredCount = 0
             stopPaging = False
-            AppState.hq.cq()
-            AppState.hq.cl(String.Empty, 1, -1)
-            accountLogLine = AppState.hq.cl(StringTable.jv(-265478881) & accountName & StringTable.jv(-265478801), 1, -1)
+            AppState.ActivityLog.ShowLatest()
+            AppState.ActivityLog.Write(String.Empty, 1, -1)
+            accountLogLine = AppState.ActivityLog.Write(StringTable.jv(-265478881) & accountName & StringTable.jv(-265478801), 1, -1)
 
             ' This first fetch only checks that the account responds. Its content is replaced by
             ' the first page fetched in the loop.
-            PageLoader.fv(accountName, False)
-            pageHtml = HttpFetcher.lm(StringTable.jv(-265478824), accountName)
+            PageLoader.AccountCookies(accountName, False)
+            pageHtml = HttpFetcher.FetchPage(StringTable.jv(-265478824), accountName)
             ' In VB, Nothing compares equal to String.Empty, so a missing page is caught by the
             ' first test as well. A failed fetch ends the whole run, including any remaining
             ' accounts.
             If pageHtml = String.Empty Or pageHtml Is Nothing Then
-                AppState.hq.cl(StringTable.jv(-265485758), 3, -1)
-                AppState.hq.cl(StringTable.jv(-265485433), 3, -1)
+                AppState.ActivityLog.Write(StringTable.jv(-265485758), 3, -1)
+                AppState.ActivityLog.Write(StringTable.jv(-265485433), 3, -1)
                 isRunning = False
                 Return
             End If
 
             Do
-                pageLogLine = AppState.hq.cl(StringTable.jv(-265485348) & CStr(pageNumber) & StringTable.jv(-265485566), 1, -1)
-                pageHtml = HttpFetcher.lm(StringTable.jv(-265485539) & CStr(pageNumber) & StringTable.jv(-265486286), accountName)
+                pageLogLine = AppState.ActivityLog.Write(StringTable.jv(-265485348) & CStr(pageNumber) & StringTable.jv(-265485566), 1, -1)
+                pageHtml = HttpFetcher.FetchPage(StringTable.jv(-265485539) & CStr(pageNumber) & StringTable.jv(-265486286), accountName)
                 If pageHtml = String.Empty Or pageHtml Is Nothing Then
-                    AppState.hq.cl(StringTable.jv(-265485758), 3, -1)
-                    AppState.hq.cl(StringTable.jv(-265485433), 3, -1)
+                    AppState.ActivityLog.Write(StringTable.jv(-265485758), 3, -1)
+                    AppState.ActivityLog.Write(StringTable.jv(-265485433), 3, -1)
                     isRunning = False
                     Return
                 End If
@@ -195,14 +195,14 @@ Module CounterOfferProcessor
                 position = InStr(1, pageHtml, StringTable.jv(-265486229))
                 If position = 0 Then
                     '<--- Write to Activity Log --->
-                    errorText = TextUtils.hx(StringTable.jv(-265486223), pageHtml)
-                    AppState.hq.cq()
-                    AppState.hq.cl(StringTable.jv(-265461781), 1, accountLogLine)
-                    AppState.hq.cl(StringTable.jv(-265462266), 3, pageLogLine)
-                    AppState.hq.cl(StringTable.jv(-265486265), 3, -1)
-                    AppState.hq.cl(StringTable.jv(-265485942) & errorText, 3, -1)
-                    AppState.hq.cl(StringTable.jv(-265485850), 3, -1)
-                    AppState.hp.cf(StringTable.jv(-265486031) & errorText & StringTable.jv(-265486000), AppState.hp.cd, 3000)
+                    errorText = TextUtils.TextAfter(StringTable.jv(-265486223), pageHtml)
+                    AppState.ActivityLog.ShowLatest()
+                    AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, accountLogLine)
+                    AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, pageLogLine)
+                    AppState.ActivityLog.Write(StringTable.jv(-265486265), 3, -1)
+                    AppState.ActivityLog.Write(StringTable.jv(-265485942) & errorText, 3, -1)
+                    AppState.ActivityLog.Write(StringTable.jv(-265485850), 3, -1)
+                    AppState.TrayNotice.Show(StringTable.jv(-265486031) & errorText & StringTable.jv(-265486000), AppState.TrayNotice.ErrorIcon, 3000)
                     isRunning = False
                     Return
                 End If
@@ -229,7 +229,7 @@ Module CounterOfferProcessor
                             If offerPosition > 0 Then
                                 itemId = Left(itemId, offerPosition - 1)
                             End If
-                            itemHtml = HttpFetcher.lm(StringTable.jv(-265484594) & itemId, accountName)
+                            itemHtml = HttpFetcher.FetchPage(StringTable.jv(-265484594) & itemId, accountName)
                             ' This normalizes the item page to the same separator used to cut ids
                             ' and offer ids.
                             itemHtml = itemHtml.Replace(StringTable.jv(-265484691), StringTable.jv(-265465465))
@@ -278,19 +278,19 @@ Module CounterOfferProcessor
                             Else
                                 ' A missing marker is reported, but the scan moves on to the next
                                 ' item without stopping.
-                                errorText = TextUtils.hx(StringTable.jv(-265484525) & itemId, pageHtml)
-                                AppState.hq.cq()
-                                AppState.hq.cl(StringTable.jv(-265484448) & itemId, 3, -1)
-                                AppState.hq.cl(StringTable.jv(-265485942) & errorText, 3, -1)
-                                AppState.hq.cl(StringTable.jv(-265485850), 3, -1)
-                                AppState.hp.cf(StringTable.jv(-265484464) & errorText & StringTable.jv(-265486000), AppState.hp.cd, 3000)
+                                errorText = TextUtils.TextAfter(StringTable.jv(-265484525) & itemId, pageHtml)
+                                AppState.ActivityLog.ShowLatest()
+                                AppState.ActivityLog.Write(StringTable.jv(-265484448) & itemId, 3, -1)
+                                AppState.ActivityLog.Write(StringTable.jv(-265485942) & errorText, 3, -1)
+                                AppState.ActivityLog.Write(StringTable.jv(-265485850), 3, -1)
+                                AppState.TrayNotice.Show(StringTable.jv(-265484464) & errorText & StringTable.jv(-265486000), AppState.TrayNotice.ErrorIcon, 3000)
                             End If
                         End If
                     End If
                     Application.DoEvents()
                 Loop While (position <> 0)
 
-                AppState.hq.cl(StringTable.jv(-265461781), 1, pageLogLine)
+                AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, pageLogLine)
                 ' Paging continues while any of the three markers appears on the page. Otherwise
                 ' the loop ends.
                 If InStr(1, pageHtml, StringTable.jv(-265485081)) > 0 Or InStr(1, pageHtml, StringTable.jv(-265485066)) > 0 Or InStr(1, pageHtml, StringTable.jv(-265485103)) > 0 Then
@@ -302,18 +302,18 @@ Module CounterOfferProcessor
                     pageNumber = 0
                 End If
             Loop While pageNumber <> 0
-            AppState.hq.cl(StringTable.jv(-265461781), 1, accountLogLine)
-            AppState.hq.cq()
+            AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, accountLogLine)
+            AppState.ActivityLog.ShowLatest()
 
             If (acceptedCount + counteredCount + skippedCount) = 0 Then
-                AppState.hq.cl(StringTable.jv(-265485277), 2, -1)
+                AppState.ActivityLog.Write(StringTable.jv(-265485277), 2, -1)
             Else
                 ' The settings table must have at least one row. Every settings read uses Rows(0).
                 If gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) = True Then
-                    AppState.hq.cl(CStr(acceptedCount) & StringTable.jv(-265485293) & TextUtils.hx(acceptedCount) & StringTable.jv(-265485216) & CStr(counteredCount) & StringTable.jv(-265485237) & TextUtils.hx(counteredCount) & StringTable.jv(-265485232) & CStr(skippedCount) & StringTable.jv(-265485293) & TextUtils.hx(skippedCount) & StringTable.jv(-265484869), 2, -1)
+                    AppState.ActivityLog.Write(CStr(acceptedCount) & StringTable.jv(-265485293) & TextUtils.PluralEnding(acceptedCount) & StringTable.jv(-265485216) & CStr(counteredCount) & StringTable.jv(-265485237) & TextUtils.PluralEnding(counteredCount) & StringTable.jv(-265485232) & CStr(skippedCount) & StringTable.jv(-265485293) & TextUtils.PluralEnding(skippedCount) & StringTable.jv(-265484869), 2, -1)
                 Else
-                    AppState.hp.cf(StringTable.jv(-265484823) & CStr(acceptedCount) & StringTable.jv(-265485293) & TextUtils.hx(acceptedCount) & StringTable.jv(-265484814), AppState.hp.ce, 8000)
-                    AppState.hq.cl(CStr(acceptedCount) & StringTable.jv(-265485293) & TextUtils.hx(acceptedCount) & StringTable.jv(-265464274) & TextUtils.ib(CStr(acceptedCount)) & StringTable.jv(-265484854) & CStr(counteredCount) & StringTable.jv(-265485237) & TextUtils.hx(counteredCount) & StringTable.jv(-265464274) & TextUtils.ib(CStr(counteredCount)) & StringTable.jv(-265484836) & CStr(skippedCount) & StringTable.jv(-265485293) & TextUtils.hx(skippedCount) & StringTable.jv(-265485010), 2, -1)
+                    AppState.TrayNotice.Show(StringTable.jv(-265484823) & CStr(acceptedCount) & StringTable.jv(-265485293) & TextUtils.PluralEnding(acceptedCount) & StringTable.jv(-265484814), AppState.TrayNotice.InfoIcon, 8000)
+                    AppState.ActivityLog.Write(CStr(acceptedCount) & StringTable.jv(-265485293) & TextUtils.PluralEnding(acceptedCount) & StringTable.jv(-265464274) & TextUtils.WasOrWere(CStr(acceptedCount)) & StringTable.jv(-265484854) & CStr(counteredCount) & StringTable.jv(-265485237) & TextUtils.PluralEnding(counteredCount) & StringTable.jv(-265464274) & TextUtils.WasOrWere(CStr(counteredCount)) & StringTable.jv(-265484836) & CStr(skippedCount) & StringTable.jv(-265485293) & TextUtils.PluralEnding(skippedCount) & StringTable.jv(-265485010), 2, -1)
                 End If
             End If
 
@@ -343,7 +343,7 @@ Module CounterOfferProcessor
         Dim requestUrl As String
         Dim isNewLayout As Boolean = False
 
-        offerHtml = HttpFetcher.lm(StringTable.jv(-265484995) & itemId & StringTable.jv(-265484335) & offerId, accountName)
+        offerHtml = HttpFetcher.FetchPage(StringTable.jv(-265484995) & itemId & StringTable.jv(-265484335) & offerId, accountName)
 
         ' The new layout is assumed only when this path yields a full price. Otherwise the fields
         ' are read with the older markers.
@@ -356,7 +356,7 @@ Module CounterOfferProcessor
                     ' This fixed offset assumes 3 characters between the match and the price, and
                     ' the older layout uses 11.
                     listPrice = Mid(offerHtml, startPos + 3, endPos - startPos - 3)
-                    listPrice = TextUtils.ic(listPrice)
+                    listPrice = TextUtils.PriceDigits(listPrice)
                     isNewLayout = True
                 End If
             End If
@@ -368,7 +368,7 @@ Module CounterOfferProcessor
                     endPos = InStr(startPos, offerHtml, StringTable.jv(-265483631))
                     If endPos > 0 Then
                         listPrice = Mid(offerHtml, startPos + 11, endPos - startPos - 11)
-                        listPrice = TextUtils.ic(listPrice)
+                        listPrice = TextUtils.PriceDigits(listPrice)
                     End If
                 End If
             End If
@@ -378,10 +378,10 @@ Module CounterOfferProcessor
         ' causes the offer to be skipped.
         If Val(listPrice) = 0 Then
             skippedCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483537), 3, -1)
-            errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-            AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483537), 3, -1)
+            errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
 
@@ -403,7 +403,7 @@ Module CounterOfferProcessor
                         If startPos > 0 Then
                             offerAmount = Mid(offerAmount, startPos + 2)
                         End If
-                        offerAmount = TextUtils.ic(offerAmount)
+                        offerAmount = TextUtils.PriceDigits(offerAmount)
                     End If
                 End If
             End If
@@ -421,7 +421,7 @@ Module CounterOfferProcessor
                         endPos = InStr(startPos, offerHtml, StringTable.jv(-265483631))
                         If endPos > 0 Then
                             offerAmount = Mid(offerHtml, startPos + 11, endPos - startPos - 11)
-                            offerAmount = TextUtils.ic(offerAmount)
+                            offerAmount = TextUtils.PriceDigits(offerAmount)
                         End If
                     End If
                 End If
@@ -430,10 +430,10 @@ Module CounterOfferProcessor
 
         If Val(offerAmount) = 0 Then
             skippedCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483377), 3, -1)
-            errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-            AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483377), 3, -1)
+            errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
 
@@ -468,10 +468,10 @@ Module CounterOfferProcessor
         ' too.
         If buyerId = String.Empty Then
             skippedCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483513), 3, -1)
-            errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-            AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483513), 3, -1)
+            errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
 
@@ -501,10 +501,10 @@ Module CounterOfferProcessor
         itemTitle = System.Web.HttpUtility.HtmlDecode(itemTitle)
         If itemTitle = String.Empty Then
             skippedCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265484150), 3, -1)
-            errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-            AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265484150), 3, -1)
+            errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
 
@@ -536,10 +536,10 @@ Module CounterOfferProcessor
         End If
         If quantity <= 0 Then
             skippedCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265484080), 3, -1)
-            errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-            AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265484080), 3, -1)
+            errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
 
@@ -569,11 +569,11 @@ Module CounterOfferProcessor
             End If
         ElseIf Not (gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265463023)) = StringTable.jv(-265479845)) Then
             skippedCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265484168), 3, -1)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265484203), 3, -1)
-            errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-            AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265484168), 3, -1)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265484203), 3, -1)
+            errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
 
@@ -585,9 +585,9 @@ Module CounterOfferProcessor
         Dim unitAmount As Double = CDbl(offerAmount) / quantity
         offerAmount = unitAmount.ToString(StringTable.jv(-265483788))
         offerPercent = CInt(Val(offerAmount) / Val(listPrice) * 100)
-        AppState.hq.cq()
+        AppState.ActivityLog.ShowLatest()
 
-        logLine = AppState.hq.cl(StringTable.jv(-265483826) & buyerId & StringTable.jv(-265483824) & itemId & StringTable.jv(-265483999) & itemTitle & StringTable.jv(-265483974), 1, -1)
+        logLine = AppState.ActivityLog.Write(StringTable.jv(-265483826) & buyerId & StringTable.jv(-265483824) & itemId & StringTable.jv(-265483999) & itemTitle & StringTable.jv(-265483974), 1, -1)
 
         ' When this settings flag is true, every offer that got this far takes this branch and
         ' returns, so the rule lookup and the percentage thresholds below never run for it.
@@ -599,10 +599,10 @@ Module CounterOfferProcessor
                     formToken = Mid(offerHtml, startPos + 13, endPos - startPos - 13)
                     If formToken = String.Empty Then
                         skippedCount += 1
-                        AppState.hq.cl(AppState.hv & StringTable.jv(-265484006), 3, -1)
-                        errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-                        AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-                        AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+                        AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265484006), 3, -1)
+                        errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+                        AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+                        AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
                         Return
                     End If
                 End If
@@ -610,7 +610,7 @@ Module CounterOfferProcessor
 
             If Not gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
                 requestUrl = StringTable.jv(-265483958) & itemId & StringTable.jv(-265482620) & formToken & StringTable.jv(-265482603) & offerId
-                offerHtml = HttpFetcher.lm(requestUrl, accountName)
+                offerHtml = HttpFetcher.FetchPage(requestUrl, accountName)
                 Dim responseToken As String = String.Empty
                 Dim lowerHtml As String
                 lowerHtml = offerHtml.ToLower()
@@ -631,23 +631,23 @@ Module CounterOfferProcessor
                 End If
 
                 requestUrl = StringTable.jv(-265482552) & itemId & StringTable.jv(-265482738) & formToken & StringTable.jv(-265484335) & offerId & StringTable.jv(-265482722) & responseToken
-                offerHtml = HttpFetcher.lm(requestUrl, accountName)
+                offerHtml = HttpFetcher.FetchPage(requestUrl, accountName)
                 If InStr(1, offerHtml, StringTable.jv(-265482646)) > 0 Then
-                    AppState.hq.cl(AppState.hv & StringTable.jv(-265482639), 1, -1)
+                    AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265482639), 1, -1)
                     '<--- Write to Activity Log --->
-                    AppState.hq.cl(StringTable.jv(-265461781), 1, logLine)
+                    AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, logLine)
                     Return
                 End If
                 skippedCount += 1
-                AppState.hq.cl(AppState.hv & StringTable.jv(-265482321), 1, -1)
-                errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-                AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-                AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+                AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265482321), 1, -1)
+                errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+                AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+                AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
                 Return
             End If
             '<--- Write to Activity Log --->
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265482351), 1, -1)
-            AppState.hq.cl(StringTable.jv(-265461781), 1, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265482351), 1, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, logLine)
             Return
         End If
 
@@ -677,13 +677,13 @@ Module CounterOfferProcessor
                     Return
                 ElseIf offerPrompt.Results = 7 Then
                     skippedCount += 1
-                    AppState.hq.cl(AppState.hv & StringTable.jv(-265483132), 3, -1)
+                    AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483132), 3, -1)
                     '<--- Write to Activity Log --->
-                    AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+                    AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
                     Return
                 Else
                     '<--- Write to Activity Log --->
-                    AppState.hq.cl(StringTable.jv(-265483046), 3, logLine)
+                    AppState.ActivityLog.Write(StringTable.jv(-265483046), 3, logLine)
                     Return
                 End If
             End If
@@ -703,19 +703,19 @@ Module CounterOfferProcessor
         ' the offer is then skipped.
         If acceptPercent < 1 Or acceptPercent > 100 Then
             skippedCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483214), 3, -1)
-            errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-            AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483214), 3, -1)
+            errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
         minimumPercent = Val(gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462845)))
         If minimumPercent < 1 Or minimumPercent > 100 Then
             skippedCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483151), 3, -1)
-            errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-            AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483151), 3, -1)
+            errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
             Return
         End If
 
@@ -735,10 +735,10 @@ Module CounterOfferProcessor
             ' to 0.00, and that offer is skipped.
             If counterAmount <= 0 Then
                 skippedCount += 1
-                AppState.hq.cl(AppState.hv & StringTable.jv(-265482832), 3, -1)
-                errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-                AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-                AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+                AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265482832), 3, -1)
+                errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+                AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+                AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
                 Return
             End If
 
@@ -747,42 +747,42 @@ Module CounterOfferProcessor
 
                 Dim messageDropped As Boolean = False
 RetryAlt:
-                offerHtml = HttpFetcher.lm(requestUrl, accountName)
+                offerHtml = HttpFetcher.FetchPage(requestUrl, accountName)
                 ' When the response carries this marker, the request is rebuilt without the
                 ' counter message and fetched once more.
                 If Not messageDropped And InStr(1, offerHtml.ToLower(), StringTable.jv(-265473396)) > 0 Then
                     messageDropped = True
                     requestUrl = StringTable.jv(-265482779) & itemId & StringTable.jv(-265483000) & CStr(quantity) & StringTable.jv(-265482983) & CStr(counterAmount) & StringTable.jv(-265482905) & offerId & StringTable.jv(-265482914)
-                    AppState.hq.cl(AppState.hv & StringTable.jv(-265473298), 1, -1)
+                    AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265473298), 1, -1)
                     GoTo RetryAlt
                 End If
 
                 If InStr(1, offerHtml, StringTable.jv(-265473490)) > 0 Then
                     counteredCount += 1
-                    AppState.hq.cl(AppState.hv & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265473436) & counterAmount.ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473446), 1, -1)
+                    AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265473436) & counterAmount.ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473446), 1, -1)
                     '<--- Write to Activity Log --->
-                    AppState.hq.cl(StringTable.jv(-265461781), 1, logLine)
+                    AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, logLine)
                     Return
                 End If
                 skippedCount += 1
-                AppState.hq.cl(AppState.hv & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265473436) & counterAmount.ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473092), 1, -1)
-                errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-                AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
+                AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265473436) & counterAmount.ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473092), 1, -1)
+                errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+                AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
                 '<--- Write to Activity Log --->
-                AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+                AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
                 Return
             End If
             counteredCount += 1
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265473436) & counterAmount.ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473134), 1, -1)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265473436) & counterAmount.ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473134), 1, -1)
             '<--- Write to Activity Log --->
-            AppState.hq.cl(StringTable.jv(-265461781), 1, logLine)
+            AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, logLine)
             Return
         End If
 
         ' In this band the offer is only logged. No counter changes and no request is sent.
         If offerPercent < acceptPercent And offerPercent >= minimumPercent Then
-            AppState.hq.cl(AppState.hv & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265473063) & CStr(minimumPercent) & StringTable.jv(-265473227), 1, -1)
-            AppState.hq.cl(StringTable.jv(-265461781), 1, logLine)
+            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265473063) & CStr(minimumPercent) & StringTable.jv(-265473227), 1, -1)
+            AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, logLine)
         End If
 
         ' offerHtml still holds the offer page fetched at the start, because every branch that
@@ -796,10 +796,10 @@ RetryAlt:
                     formToken = Mid(offerHtml, startPos + 22, endPos - startPos - 22)
                     If formToken = String.Empty Then
                         skippedCount += 1
-                        AppState.hq.cl(AppState.hv & StringTable.jv(-265484006), 3, -1)
-                        errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-                        AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
-                        AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+                        AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265484006), 3, -1)
+                        errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+                        AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
+                        AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
                         Return
                     End If
 
@@ -808,26 +808,26 @@ RetryAlt:
                     If Not gudsAuction.Tables(StringTable.jv(-265465574)).Rows(0)(StringTable.jv(-265462868)) Then
                         ' The accept request sends the per-unit amount and the quantity together
                         ' with the token.
-                        offerHtml = HttpFetcher.lm(StringTable.jv(-265473163) & itemId & StringTable.jv(-265483000) & CStr(quantity) & StringTable.jv(-265482983) & offerAmount & StringTable.jv(-265473910) & offerId & StringTable.jv(-265473900) & formToken & StringTable.jv(-265473820), accountName)
+                        offerHtml = HttpFetcher.FetchPage(StringTable.jv(-265473163) & itemId & StringTable.jv(-265483000) & CStr(quantity) & StringTable.jv(-265482983) & offerAmount & StringTable.jv(-265473910) & offerId & StringTable.jv(-265473900) & formToken & StringTable.jv(-265473820), accountName)
                         If InStr(1, offerHtml, StringTable.jv(-265473831)) > 0 Then
                             acceptedCount += 1
-                            AppState.hq.cl(AppState.hv & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265474016) & Math.Round(Val(listPrice) * (acceptPercent / 100), 2).ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265474021), 1, -1)
+                            AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265474016) & Math.Round(Val(listPrice) * (acceptPercent / 100), 2).ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265474021), 1, -1)
                             '<--- Write to Activity Log --->
-                            AppState.hq.cl(StringTable.jv(-265461781), 1, logLine)
+                            AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, logLine)
                             Return
                         End If
                         skippedCount += 1
-                        AppState.hq.cl(AppState.hv & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265474016) & Math.Round(Val(listPrice) * (acceptPercent / 100), 2).ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473925), 3, -1)
-                        errorText = TextUtils.hx(StringTable.jv(-265483561), offerHtml)
-                        AppState.hq.cl(AppState.hv & StringTable.jv(-265483720) & errorText, 3, -1)
+                        AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265474016) & Math.Round(Val(listPrice) * (acceptPercent / 100), 2).ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473925), 3, -1)
+                        errorText = TextUtils.TextAfter(StringTable.jv(-265483561), offerHtml)
+                        AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483720) & errorText, 3, -1)
                         '<--- Write to Activity Log --->
-                        AppState.hq.cl(StringTable.jv(-265462266), 3, logLine)
+                        AppState.ActivityLog.Write(StringTable.jv(-265462266), 3, logLine)
                         Return
                     End If
                     acceptedCount += 1
-                    AppState.hq.cl(AppState.hv & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265474016) & Math.Round(Val(listPrice) * (acceptPercent / 100), 2).ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473953), 1, -1)
+                    AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265473523) & offerAmount & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(offerPercent) & StringTable.jv(-265474016) & Math.Round(Val(listPrice) * (acceptPercent / 100), 2).ToString(StringTable.jv(-265483788)) & StringTable.jv(-265473519) & CStr(quantity) & StringTable.jv(-265473429) & CStr(acceptPercent) & StringTable.jv(-265473953), 1, -1)
                     '<--- Write to Activity Log --->
-                    AppState.hq.cl(StringTable.jv(-265461781), 1, logLine)
+                    AppState.ActivityLog.Write(StringTable.jv(-265461781), 1, logLine)
                 End If
             End If
         End If

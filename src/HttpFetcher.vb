@@ -4,10 +4,10 @@ Module HttpFetcher
     ''' GETs the url with the account's cookies and returns the page's text, or String.Empty on any
     ''' failure, since the callers test for an empty page.
     ''' </summary>
-    Public Function lm(ByVal url As String, ByVal accountName As String) As String
+    Public Function FetchPage(ByVal url As String, ByVal accountName As String) As String
         Try
             Dim request As Net.HttpWebRequest = CType(Net.WebRequest.Create(url), Net.HttpWebRequest)
-            request.CookieContainer = PageLoader.fv(accountName, False)
+            request.CookieContainer = PageLoader.AccountCookies(accountName, False)
             Using response As Net.WebResponse = request.GetResponse(), reader As New IO.StreamReader(response.GetResponseStream())
                 Return reader.ReadToEnd()
             End Using

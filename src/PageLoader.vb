@@ -10,7 +10,7 @@ Module PageLoader
     ''' The account's cookies: a new container when renew is True or the account has none yet,
     ''' else the one it has.
     ''' </summary>
-    Public Function fv(ByVal accountName As String, ByVal renew As Boolean) As Net.CookieContainer
+    Public Function AccountCookies(ByVal accountName As String, ByVal renew As Boolean) As Net.CookieContainer
         If renew OrElse Not mSessions.ContainsKey(accountName) Then
             mSessions(accountName) = New Net.CookieContainer()
         End If

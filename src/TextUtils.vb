@@ -4,7 +4,7 @@ Module TextUtils
     ''' The text after marker in html, up to the next "&lt;", trimmed; String.Empty where the marker
     ''' is absent.
     ''' </summary>
-    Public Function hx(ByVal marker As String, ByVal html As String) As String
+    Public Function TextAfter(ByVal marker As String, ByVal html As String) As String
         Dim startPos As Integer = InStr(1, html, marker)
         If startPos = 0 Then
             Return String.Empty
@@ -18,17 +18,17 @@ Module TextUtils
     End Function
 
     ''' <summary>"s" unless count is 1.</summary>
-    Public Function hx(ByVal count As Integer) As String
+    Public Function PluralEnding(ByVal count As Integer) As String
         Return If(count = 1, String.Empty, "s")
     End Function
 
     ''' <summary>"was" where count is "1", else "were".</summary>
-    Public Function ib(ByVal count As String) As String
+    Public Function WasOrWere(ByVal count As String) As String
         Return If(count = "1", "was", "were")
     End Function
 
     ''' <summary>Only the price's digits and decimal point: "US $1,250.50" gives "1250.50".</summary>
-    Public Function ic(ByVal price As String) As String
+    Public Function PriceDigits(ByVal price As String) As String
         Dim digits As New Text.StringBuilder()
         For Each character As Char In price
             If Char.IsDigit(character) OrElse character = "."c Then

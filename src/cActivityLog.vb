@@ -14,7 +14,7 @@ Public Class cActivityLog
     ''' With line -1, appends text as a new line and returns its index; otherwise adds text to the
     ''' end of that line, which takes the colour of the level, and returns the line.
     ''' </summary>
-    Public Function cl(ByVal text As String, ByVal level As Integer, ByVal line As Integer) As Integer
+    Public Function Write(ByVal text As String, ByVal level As Integer, ByVal line As Integer) As Integer
         Dim entry As ListViewItem
         If line = -1 Then
             entry = mList.Items.Add(text)
@@ -27,7 +27,7 @@ Public Class cActivityLog
     End Function
 
     ''' <summary>Brings the last line into view and repaints, since a run holds the UI thread.</summary>
-    Public Sub cq()
+    Public Sub ShowLatest()
         If mList.Items.Count > 0 Then
             mList.Items(mList.Items.Count - 1).EnsureVisible()
         End If

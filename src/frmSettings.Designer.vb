@@ -22,24 +22,24 @@ Partial Class frmSettings
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.jw = New System.Windows.Forms.TabControl
+        Me.SettingsTabControl = New System.Windows.Forms.TabControl
         Me.AccountsTabPage = New System.Windows.Forms.TabPage
         Me.AccountsGrid = New System.Windows.Forms.DataGridView
         Me.SettingsTabPage = New System.Windows.Forms.TabPage
         Me.SettingsGrid = New System.Windows.Forms.DataGridView
-        Me.jw.SuspendLayout()
+        Me.SettingsTabControl.SuspendLayout()
         Me.AccountsTabPage.SuspendLayout()
         Me.SettingsTabPage.SuspendLayout()
         Me.SuspendLayout()
         '
-        'jw
+        'SettingsTabControl
         '
-        Me.jw.Controls.Add(Me.AccountsTabPage)
-        Me.jw.Controls.Add(Me.SettingsTabPage)
-        Me.jw.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.jw.Name = "jw"
-        Me.jw.SelectedIndex = 0
-        Me.jw.TabIndex = 0
+        Me.SettingsTabControl.Controls.Add(Me.AccountsTabPage)
+        Me.SettingsTabControl.Controls.Add(Me.SettingsTabPage)
+        Me.SettingsTabControl.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.SettingsTabControl.Name = "SettingsTabControl"
+        Me.SettingsTabControl.SelectedIndex = 0
+        Me.SettingsTabControl.TabIndex = 0
         '
         'AccountsTabPage
         '
@@ -77,17 +77,17 @@ Partial Class frmSettings
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(600, 300)
-        Me.Controls.Add(Me.jw)
+        Me.Controls.Add(Me.SettingsTabControl)
         Me.Name = "frmSettings"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Settings"
-        Me.jw.ResumeLayout(False)
+        Me.SettingsTabControl.ResumeLayout(False)
         Me.AccountsTabPage.ResumeLayout(False)
         Me.SettingsTabPage.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents jw As System.Windows.Forms.TabControl
+    Friend WithEvents SettingsTabControl As System.Windows.Forms.TabControl
     Friend WithEvents AccountsTabPage As System.Windows.Forms.TabPage
     Friend WithEvents AccountsGrid As System.Windows.Forms.DataGridView
     Friend WithEvents SettingsTabPage As System.Windows.Forms.TabPage

@@ -26,7 +26,7 @@ Public Class frmSettings
         Call UpdateAuctionDataset()
 
         ' ProcessAllRows waits for this.
-        AppState.hs = False
+        AppState.SettingsOpen = False
     End Sub
 
 End Class

@@ -9,8 +9,8 @@ Public Class frmViewMain
 
         TrayIcon.Icon = Me.Icon
         TrayIcon.Visible = True
-        AppState.hq = New cActivityLog(ActivityListView)
-        AppState.hp = New cTrayNotice(TrayIcon)
+        AppState.ActivityLog = New cActivityLog(ActivityListView)
+        AppState.TrayNotice = New cTrayNotice(TrayIcon)
     End Sub
 
     Private Sub ProcessOffersButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProcessOffersButton.Click
@@ -21,8 +21,8 @@ Public Class frmViewMain
     End Sub
 
     Private Sub SettingsButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SettingsButton.Click
-        If AppState.hs = False Then
-            AppState.hs = True
+        If AppState.SettingsOpen = False Then
+            AppState.SettingsOpen = True
             Dim settingsForm As New frmSettings
             settingsForm.Show()
         End If

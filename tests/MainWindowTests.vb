@@ -47,14 +47,14 @@ Public Class MainWindowTests
             WhenShown(Of frmSettings)(
                 Sub(settingsForm)
                     settingsSeen = True
-                    Assert.True(AppState.hs)
+                    Assert.True(AppState.SettingsOpen)
                     settingsForm.Close()
                 End Sub)
             main.ProcessOffersButton.PerformClick()
         End Using
 
         Assert.True(settingsSeen)
-        Assert.False(AppState.hs)
+        Assert.False(AppState.SettingsOpen)
     End Sub
 
     <Fact>
@@ -62,11 +62,11 @@ Public Class MainWindowTests
         UseNewDataFile()
         Using main As New frmViewMain
             main.Show()
-            Dim first As Integer = AppState.hq.cl("first", 1, -1)
-            Dim second As Integer = AppState.hq.cl("second", 2, -1)
-            Assert.Equal(first, AppState.hq.cl(" done", 1, first))
-            AppState.hq.cl("third", 3, -1)
-            AppState.hq.cq()
+            Dim first As Integer = AppState.ActivityLog.Write("first", 1, -1)
+            Dim second As Integer = AppState.ActivityLog.Write("second", 2, -1)
+            Assert.Equal(first, AppState.ActivityLog.Write(" done", 1, first))
+            AppState.ActivityLog.Write("third", 3, -1)
+            AppState.ActivityLog.ShowLatest()
 
             Assert.Equal({"first done", "second", "third"}, LogLines(main))
             Dim colours As Color() = main.ActivityListView.Items.Cast(Of ListViewItem)().Select(Function(i) i.ForeColor).ToArray()
@@ -80,7 +80,7 @@ Public Class MainWindowTests
         Using main As New frmViewMain
             main.Show()
             main.SettingsButton.PerformClick()
-            Assert.True(AppState.hs)
+            Assert.True(AppState.SettingsOpen)
             Dim settingsForm As frmSettings = Application.OpenForms.OfType(Of frmSettings)().Single()
             Dim grid As DataGridView = settingsForm.AccountsGrid
             grid.Focus()
@@ -90,7 +90,7 @@ Public Class MainWindowTests
             settingsForm.Close()
         End Using
 
-        Assert.False(AppState.hs)
+        Assert.False(AppState.SettingsOpen)
         LoadAuctionDataset()
         Assert.Equal({"seller2"}, gudsAuction.Tables(StringTable.jv(-265463126)).Rows.Cast(Of DataRow)().Select(Function(r) r(0)).ToArray())
     End Sub

@@ -43,17 +43,17 @@ Public Class OfferPartsTests
         Dim listener As New Net.HttpListener()
         Dim site As String = StartSite(listener)
         Try
-            PageLoader.fv("first", True)
-            PageLoader.fv("second", True)
-            Assert.Equal("hello", HttpFetcher.lm(site & "set", "first"))
-            Assert.Equal("cookies:session=abc", HttpFetcher.lm(site & "echo", "first"))
-            Assert.Equal("cookies:", HttpFetcher.lm(site & "echo", "second"))
+            PageLoader.AccountCookies("first", True)
+            PageLoader.AccountCookies("second", True)
+            Assert.Equal("hello", HttpFetcher.FetchPage(site & "set", "first"))
+            Assert.Equal("cookies:session=abc", HttpFetcher.FetchPage(site & "echo", "first"))
+            Assert.Equal("cookies:", HttpFetcher.FetchPage(site & "echo", "second"))
 
-            PageLoader.fv("first", True)
-            Assert.Equal("cookies:", HttpFetcher.lm(site & "echo", "first"))
+            PageLoader.AccountCookies("first", True)
+            Assert.Equal("cookies:", HttpFetcher.FetchPage(site & "echo", "first"))
 
-            Assert.Equal(String.Empty, HttpFetcher.lm(site & "missing", "first"))
-            Assert.Equal(String.Empty, HttpFetcher.lm(StringTable.jv(-265478824), "first"))
+            Assert.Equal(String.Empty, HttpFetcher.FetchPage(site & "missing", "first"))
+            Assert.Equal(String.Empty, HttpFetcher.FetchPage(StringTable.jv(-265478824), "first"))
         Finally
             listener.Stop()
         End Try
@@ -61,11 +61,11 @@ Public Class OfferPartsTests
 
     <Fact>
     Public Sub TextUtilsCutsMarkersPluralsAndPrices()
-        Assert.Equal("Item ended", TextUtils.hx("class=""err"">", "<p class=""err"">  Item ended </p>"))
-        Assert.Equal(String.Empty, TextUtils.hx("class=""err"">", "<p>fine</p>"))
-        Assert.Equal({"s", "", "s"}, {TextUtils.hx(0), TextUtils.hx(1), TextUtils.hx(2)})
-        Assert.Equal({"was", "were"}, {TextUtils.ib("1"), TextUtils.ib("3")})
-        Assert.Equal("1250.50", TextUtils.ic("US $1,250.50"))
+        Assert.Equal("Item ended", TextUtils.TextAfter("class=""err"">", "<p class=""err"">  Item ended </p>"))
+        Assert.Equal(String.Empty, TextUtils.TextAfter("class=""err"">", "<p>fine</p>"))
+        Assert.Equal({"s", "", "s"}, {TextUtils.PluralEnding(0), TextUtils.PluralEnding(1), TextUtils.PluralEnding(2)})
+        Assert.Equal({"was", "were"}, {TextUtils.WasOrWere("1"), TextUtils.WasOrWere("3")})
+        Assert.Equal("1250.50", TextUtils.PriceDigits("US $1,250.50"))
     End Sub
 
     Private Shared Function Answer(ByVal click As String, ByVal seconds As Integer) As Integer

@@ -5,7 +5,7 @@ Module TestHelpers
     Friend Sub UseNewDataFile()
         gsDATAFILE = IO.Path.Combine(IO.Path.GetTempPath(), "CounterOffer.Tests", Guid.NewGuid().ToString(), "CounterOffer.xml")
         LoadAuctionDataset()
-        AppState.hs = False
+        AppState.SettingsOpen = False
     End Sub
 
     ''' <summary>

@@ -624,8 +624,7 @@ Module CounterOfferProcessor
                         Dim tokenEnd As Integer
                         tokenEnd = InStr(endPos + 7, lowerHtml, StringTable.jv(-265462608))
                         If tokenEnd > 0 Then
-                            errorText = Mid(offerHtml, endPos + 7, tokenEnd - endPos - 7)
-                            responseToken = errorText.Trim()
+                            responseToken = Mid(offerHtml, endPos + 7, tokenEnd - endPos - 7).Trim()
                         End If
                     End If
                 End If
@@ -660,7 +659,7 @@ Module CounterOfferProcessor
                 '<--- Check offered amounts --->
                 Dim offerPrompt As New CounterOffer.cMessageBox()
                 offerPrompt.DefaultNo = True
-                offerPrompt.Display(buyerId & StringTable.jv(-265482452) & offerAmount & StringTable.jv(-265483824) & itemId & StringTable.jv(-265482487) & itemTitle & StringTable.jv(-265482493) & listPrice & StringTable.jv(-265482465) & offerNote & StringTable.jv(-265482431), 4, StringTable.jv(-265483086), 30)
+                offerPrompt.Display(buyerId & StringTable.jv(-265482452) & offerAmount & StringTable.jv(-265483824) & itemId & StringTable.jv(-265482487) & itemTitle & StringTable.jv(-265482493) & listPrice & StringTable.jv(-265482465) & offerNote & StringTable.jv(-265482431), MsgBoxStyle.YesNo, StringTable.jv(-265483086), 30)
                 ' This waits for an answer while pumping messages. The rest of the run is paused
                 ' until Results becomes nonzero.
                 Do
@@ -675,7 +674,7 @@ Module CounterOfferProcessor
                     recordRow(StringTable.jv(-265463171)) = Now
                     gudsAuction.Tables(StringTable.jv(-265463241)).Rows.Add(recordRow)
                     Return
-                ElseIf offerPrompt.Results = 7 Then
+                ElseIf offerPrompt.Results = vbNo Then
                     skippedCount += 1
                     AppState.ActivityLog.Write(AppState.OfferIndent & StringTable.jv(-265483132), 3, -1)
                     '<--- Write to Activity Log --->

@@ -13,7 +13,7 @@ Public Class cMessageBox
     Private WithEvents mForm As Form
     Private WithEvents mTimer As Timer
 
-    ''' <summary>Shows text and title with Yes and No buttons (buttons 4, MsgBoxStyle.YesNo, the only style the program uses).</summary>
+    ''' <summary>Shows text and title with Yes and No buttons (MsgBoxStyle.YesNo, the only style the program uses).</summary>
     Public Sub Display(ByVal text As String, ByVal buttons As MsgBoxStyle, ByVal title As String, ByVal seconds As Integer)
         Results = 0
         mForm = New Form With {.Text = title, .FormBorderStyle = FormBorderStyle.FixedDialog, .MaximizeBox = False, .MinimizeBox = False,

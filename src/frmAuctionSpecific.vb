@@ -8,7 +8,7 @@ Public Class frmAuctionSpecific
 
 #Region " Private Functions "
 
-  Private Sub frmProductSpecificDiscounts_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub frmAuctionSpecific_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     Me.Icon = frmSplash.Icon
 
@@ -74,8 +74,6 @@ Public Class frmAuctionSpecific
   Private Sub cmdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddButton.Click
     Dim lstEntry As ListViewItem
 
-    Dim prop As New frmAuctionSpecificProperties
-
     ' Cleared before the dialog opens. A non-empty value afterwards is treated as the key of the
     ' newly added row.
     gsAUCTIONID = String.Empty
@@ -137,8 +135,6 @@ Public Class frmAuctionSpecific
   End Sub
 
   Private Sub cmdModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ModifyButton.Click
-
-    Dim prop As New frmAuctionSpecificProperties
 
     If KeywordsListView.SelectedItems.Count = 0 Then
       Exit Sub
@@ -236,7 +232,7 @@ Public Class frmAuctionSpecific
 
   End Sub
 
-  Private Sub frmProductSpecificDiscounts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles KeywordsListView.KeyDown
+  Private Sub KeywordsListView_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles KeywordsListView.KeyDown
     ' Keyboard shortcuts reuse the button handlers, so the same selection checks apply.
     If e.KeyCode = Keys.Insert Then
       ' Pressing the insert key will run the Add action

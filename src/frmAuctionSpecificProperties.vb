@@ -1,5 +1,4 @@
 Public Class frmAuctionSpecificProperties
-    Dim vLanguage As String
 
     Private Sub frmAuctionSpecificProperties_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = frmViewMain.Icon
@@ -10,7 +9,7 @@ Public Class frmAuctionSpecificProperties
         Dim vText As String = Me.BinPriceTextBox.Text
         Dim vLoop As Integer
         Dim vIndex As Integer
-        Dim oRanNum As Single
+        Dim vPercentage As Single
 
         If vText <> String.Empty Then
             vText = Replace(vText, "$", String.Empty)
@@ -70,13 +69,13 @@ Public Class frmAuctionSpecificProperties
         vItem(gsBEST_OFFER_MESSAGE) = Me.BestOfferMessageTextBox.Text
 
 
-        oRanNum = Val(Me.MinimumOfferPercentageTextBox.Text)
+        vPercentage = Val(Me.MinimumOfferPercentageTextBox.Text)
 
-        If oRanNum = 0 Then
-            oRanNum = 100
+        If vPercentage = 0 Then
+            vPercentage = 100
         End If
 
-        vItem(gsPERCENTAGE_DISCOUNT) = oRanNum
+        vItem(gsPERCENTAGE_DISCOUNT) = vPercentage
         vItem(gsAUCTION) = Me.BinPriceTextBox.Text
 
 
